@@ -168,7 +168,7 @@ Partial Public Class MainWindow
     Private Declare Function FindWindow Lib "user32.dll" Alias "FindWindowA" (ByVal ipClassname As String, ByVal ipWindowName As String) As Integer
 
     <DllImport("user32.dll")>
-    Private Shared Function GetWindowRect(ByVal hWnd As IntPtr, <Out()> ByRef lpRect As RECT) As Boolean
+    Friend Shared Function GetWindowRect(ByVal hWnd As IntPtr, <Out()> ByRef lpRect As RECT) As Boolean
     End Function
 
     Public PROCESS_NAME_ARRAY(10000) As String
