@@ -77,7 +77,7 @@ Partial Public Class MainWindow
     Private Const SWP_NOSIZE As UInteger = &H1
     Private Const SWP_NOMOVE As UInteger = &H2
     Private Const SWP_SHOWWINDOW As UInteger = &H40
-    Private Const SWP_ASYNCWINDOWPOS As UInteger = &HFA0
+    Private Const SWP_ASYNCWINDOWPOS As UInteger = &H4000
 
     Private Structure POINTAPI
         Public x As Integer
@@ -227,7 +227,7 @@ Partial Public Class MainWindow
                         CONFIRM_SOUND()
 
                     Else
-                        Task.Delay(500)
+                        Task.Delay(500).Wait()
                     End If
 
                     Application.Current.Shutdown()
@@ -402,6 +402,7 @@ Partial Public Class MainWindow
                     bmpImage.CacheOption = BitmapCacheOption.OnLoad ' This allows closing the MemoryStream after initialization
                     bmpImage.EndInit()
                 End Using
+                capturedImage.Dispose()
 
                 'Instantiate Image Control and set source to bitmap created above
                 Dim myPicture As New Image
@@ -686,6 +687,7 @@ Partial Public Class MainWindow
         Dim styleEx As Integer = GetWindowLong(hWnd, GWL_EXSTYLE)
 
         Dim placement As New WINDOWPLACEMENT
+        placement.Length = Marshal.SizeOf(placement)
         GetWindowPlacement(hWnd, placement)
 
 
@@ -732,6 +734,7 @@ Partial Public Class MainWindow
                 Return False
 
             End If
+            capturedImage.Dispose()
 
 
         End If
