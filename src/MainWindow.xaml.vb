@@ -682,8 +682,8 @@ Partial Public Class MainWindow
         GetWindowText(hWnd, winText, 512)
 
         ' GetWindow with 4 (GW_OWNER) returns the owner handle, so this flag is true when the
-        ' window has an owner. It does not test visibility.
-        Dim visible As Boolean = (GetWindow(hWnd, 4) <> 0)
+        ' window has an owner.
+        Dim hasOwner As Boolean = (GetWindow(hWnd, 4) <> 0)
         Dim styleEx As Integer = GetWindowLong(hWnd, GWL_EXSTYLE)
 
         Dim placement As New WINDOWPLACEMENT
@@ -704,10 +704,10 @@ Partial Public Class MainWindow
         ElseIf GetParent(hWnd) <> 0 Then
             Return False
 
-        ElseIf ((styleEx And WS_EX_TOOLWINDOW) <> 0) And (Not visible) Then
+        ElseIf ((styleEx And WS_EX_TOOLWINDOW) <> 0) And (Not hasOwner) Then
             Return False
 
-        ElseIf ((styleEx And WS_EX_APPWINDOW) = 0) And (visible) Then
+        ElseIf ((styleEx And WS_EX_APPWINDOW) = 0) And (hasOwner) Then
             Return False
 
 
