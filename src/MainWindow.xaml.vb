@@ -483,7 +483,6 @@ Partial Public Class MainWindow
         ' Pads the grid to at least four slots with faded placeholders. e is the 1-based slot
         ' number, so 1 window yields placeholders in slots 2, 3 and 4.
         If MYARRAY.Count < 4 Then
-            Dim TEST As Integer = 4 - MYARRAY.Count
             Dim myrowIndex As Integer
             Dim mycolumnIndex As Integer
             For e = MYARRAY.Count + 1 To 4
@@ -616,7 +615,6 @@ Partial Public Class MainWindow
     ' Event handler for border mouse leave
     Private Sub Border_MouseLeave(sender As Object, e As MouseEventArgs)
         Dim b As Border = CType(sender, Border)
-        Dim sp As StackPanel = CType(b.Child, StackPanel)
         b.BorderThickness = New Thickness(0)
         MarkWin.Close()
     End Sub
