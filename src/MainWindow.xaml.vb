@@ -272,23 +272,23 @@ Partial Public Class MainWindow
         ' unscaled pixels.
         SetProcessDPIAware()
 
-        Dim TEMP2 As New RECT
+        Dim foregroundRect As New RECT
 
-        GetWindowRect(lhwnd, TEMP2)
+        GetWindowRect(lhwnd, foregroundRect)
 
 
-        Dim M As New MarkWindow
+        Dim marker As New MarkWindow
 
         ' Shrinks the marker inside the window rectangle. For Left 100, Right 900, Top 50 and
         ' Bottom 650, the marker sits at 107,50 and is 786 by 593.
-        M.Left = TEMP2.Left + 8 - 1
-        M.Top = TEMP2.Top
-        M.Width = TEMP2.Right - TEMP2.Left - 16 + 2
-        M.Height = TEMP2.Bottom - TEMP2.Top - 8 + 1
-        M.Topmost = True
-        M.Activate()
+        marker.Left = foregroundRect.Left + 8 - 1
+        marker.Top = foregroundRect.Top
+        marker.Width = foregroundRect.Right - foregroundRect.Left - 16 + 2
+        marker.Height = foregroundRect.Bottom - foregroundRect.Top - 8 + 1
+        marker.Topmost = True
+        marker.Activate()
 
-        M.Show()
+        marker.Show()
 
     End Sub
 
@@ -307,35 +307,35 @@ Partial Public Class MainWindow
         Dim all As Process() = Process.GetProcesses()
 
         ' Keeps processes whose main window passes the filter, ordered by descending handle value.
-        Dim MYARRAY As List(Of Tuple(Of String, Integer)) = (From p In all
+        Dim activeWindows As List(Of Tuple(Of String, Integer)) = (From p In all
                                                              Where ProcessIsActiveWindow(CType(p.MainWindowHandle, Integer))
                                                              Order By -p.MainWindowHandle.ToInt64
                                                              Select Tuple.Create(p.MainWindowTitle, p.Id)).ToList()
 
 
         Dim w As Integer
-        Dim x As Integer
+        Dim rowCount As Integer
 
         ' Entries are resolved again by title through FindWindow, and the handle found that way
         ' must also pass the filter. The loop runs backwards so RemoveAt does not shift entries
         ' that have not been visited yet.
-        For w = MYARRAY.Count - 1 To 0 Step -1
+        For w = activeWindows.Count - 1 To 0 Step -1
             Dim ipWindowName As String
             Dim ipClassname As String
             ipClassname = Nothing
-            ipWindowName = MYARRAY(w).Item1
+            ipWindowName = activeWindows(w).Item1
 
             Dim hwnd As IntPtr = FindWindow(ipClassname, ipWindowName)
 
             If Not ProcessIsActiveWindow(hwnd) Then
-                MYARRAY.RemoveAt(w)
+                activeWindows.RemoveAt(w)
             End If
         Next
 
         Dim I As Integer = 0
 
         ' With nothing to list, the user is told and the application is asked to shut down.
-        If MYARRAY.Count = 0 Then
+        If activeWindows.Count = 0 Then
 
             MsgBox("There are no Active Windows to choose from", vbCritical, "FORCE WINDOW")
             Application.Current.Shutdown()
@@ -345,12 +345,12 @@ Partial Public Class MainWindow
         ' Two tiles fit per row. Fewer than 3 windows get an extra row so the four-slot layout has
         ' two rows. For example, 5 windows give 3 rows, 2 windows give 1 + 1 = 2 rows, and 1
         ' window also gives 2 rows.
-        x = Math.Ceiling(MYARRAY.Count / 2)
+        rowCount = Math.Ceiling(activeWindows.Count / 2)
 
-        If MYARRAY.Count < 3 Then
-            x = x + 1
+        If activeWindows.Count < 3 Then
+            rowCount = rowCount + 1
         End If
-        For row = 0 To x - 1
+        For row = 0 To rowCount - 1
             Dim myrow As New RowDefinition()
 
             ' Configure the properties of the row
@@ -362,18 +362,18 @@ Partial Public Class MainWindow
 
         Next
 
-        For row = 0 To x - 1
+        For row = 0 To rowCount - 1
 
 
             Dim j As Integer = 0
             Do
-            If I < MYARRAY.Count Then
+            If I < activeWindows.Count Then
 
                 Dim ipWindowName As String
 
                 Dim ipClassname As String
                 ipClassname = Nothing
-                ipWindowName = MYARRAY(I).Item1
+                ipWindowName = activeWindows(I).Item1
 
                 Dim hwnd = FindWindow(ipClassname, ipWindowName)
 
@@ -415,7 +415,7 @@ Partial Public Class MainWindow
                 myStackPanel.Children.Add(myPicture)
 
                 Dim myTextBlock As New TextBlock()
-                myTextBlock.Text = MYARRAY(I).Item1
+                myTextBlock.Text = activeWindows(I).Item1
                 myTextBlock.TextTrimming = TextTrimming.CharacterEllipsis
 
                 myTextBlock.VerticalAlignment = VerticalAlignment.Bottom ' Vertically align the TextBlock
@@ -438,7 +438,7 @@ Partial Public Class MainWindow
                 myStackPanel.Children.Add(myTextBlock)
 
                 Dim myToolTip As New ToolTip()
-                myToolTip.Content = $"Process ID : {MYARRAY(I).Item2}"
+                myToolTip.Content = $"Process ID : {activeWindows(I).Item2}"
 
                 myTextBlock.ToolTip = myToolTip
 
@@ -482,10 +482,10 @@ Partial Public Class MainWindow
 
         ' Pads the grid to at least four slots with faded placeholders. e is the 1-based slot
         ' number, so 1 window yields placeholders in slots 2, 3 and 4.
-        If MYARRAY.Count < 4 Then
+        If activeWindows.Count < 4 Then
             Dim myrowIndex As Integer
             Dim mycolumnIndex As Integer
-            For e = MYARRAY.Count + 1 To 4
+            For e = activeWindows.Count + 1 To 4
 
                 If e = 1 Then
                     myrowIndex = 0
